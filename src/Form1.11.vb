@@ -5,8 +5,7 @@ Partial Public Class Form1
 
     Inherits System.Windows.Forms.Form
 
-    Dim StartRecord, mode1mouseb, mode2mouseb, range1mouseb, range2mouseb As Boolean, _
-    mous, DBCScode, Europe, key, box, wheel, keyd As Boolean
+    Dim StartRecord As Boolean
 
     ''' <summary>
     ''' Reads the file Save_Setting writes, one value per line: title, COM index, interval H, M, S,
@@ -190,23 +189,23 @@ Partial Public Class Form1
         Call HideAll()
     End Sub
 
-    Private Sub GB_Program_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GB_Program_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GB_Program.MouseDown
         Call HideAll()
     End Sub
 
-    Private Sub Label26_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Label26_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label26.MouseDown
         Call HideAll()
     End Sub
 
-    Private Sub Label24_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Label24_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label24.MouseDown
         Call HideAll()
     End Sub
 
-    Private Sub Label10_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Label10_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label10.MouseDown
         Call HideAll()
     End Sub
 
-    Private Sub Label14_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Label14_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label14.MouseDown
         Call HideAll()
     End Sub
 

@@ -355,4 +355,9 @@ kl11:
         sec1time = 0
     End Sub
 
+    ' Lets the form's pending UI work run before the poll.
+    Private Sub uitimer()
+        Application.DoEvents()
+    End Sub
+
 End Class
