@@ -158,6 +158,7 @@ Partial Public Class Form1
 				
 			Case "Square"
 				Me.GroupBox1.Text = "Output"
+				Me.GroupBox4.Enabled = True
 
 				' Runs the Stop handler before the buttons below are disabled.
 				Me.BN_Stop_Click(eventSender, eventArgs)

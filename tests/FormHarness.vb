@@ -24,12 +24,34 @@ Module FormHarness
 
     ' A left click on the grid at the centre of the given cell.
     Sub ClickCell(ByVal form As Form1, ByVal row As Integer, ByVal col As Integer)
-        Dim click As Reflection.MethodInfo = GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        click.Invoke(form.Grid4, New Object() {New MouseEventArgs(MouseButtons.Left, 1, col * 72 + 36, row * 18 + 9, 0)})
+        Raise(form.Grid4, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, col * 72 + 36, row * 18 + 9, 0))
+    End Sub
+
+    ' Starts a meter stand-in on COM n and picks that port in the Setting tab's list.
+    Function Connect(ByVal form As Form1, ByVal com As Integer, ByVal model As String, Optional ByVal dial As Integer = 2) As MeterStandIn.Meter
+        Dim meter As New MeterStandIn.Meter(com, model)
+        meter.Command("dial " & dial)
+        meter.Start()
+        form.CB_COM.SelectedIndex = com - 1
+        Return meter
+    End Function
+
+    ' Whether the meter has received this command line.
+    Function Sent(ByVal meter As MeterStandIn.Meter, ByVal line As String) As Boolean
+        SyncLock meter
+            Return meter.Received.Contains(line)
+        End SyncLock
+    End Function
+
+    ' Calls a control's protected On... method, as a mouse or key event would.
+    Sub Raise(ByVal control As Control, ByVal method As String, ByVal e As EventArgs)
+        control.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, New Object() {e})
     End Sub
 
     ' Closes nothing: Form1's Closing asks the user, so the form is only hidden and disposed.
-    Sub Discard(ByVal form As Form1)
+    Sub Discard(ByVal form As Form1, Optional ByVal meter As MeterStandIn.Meter = Nothing)
+        form.AxMSComm1.PortOpen = False
+        If meter IsNot Nothing Then meter.Stop()
         form.Hide()
         form.Dispose()
     End Sub

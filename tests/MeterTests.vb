@@ -1,0 +1,107 @@
+<TestFixture, Apartment(Threading.ApartmentState.STA)>
+Public Class MeterTests
+
+    Private form As Form1
+    Private meter As MeterStandIn.Meter
+
+    <TearDown>
+    Public Sub Done()
+        Discard(form, meter)
+    End Sub
+
+    Private Function Connected() As Boolean
+        Return Pump(5, Function() form.LB_COM.Text.EndsWith("Connected"))
+    End Function
+
+    <Test>
+    Public Sub ConnectsAndListsTheDialFunctions()
+        form = OpenForm()
+        meter = Connect(form, 2, "99")
+        Assert.That(Connected(), [Is].True, form.LB_COM.Text)
+        Assert.That(form.CB_Mode1.Items.Cast(Of String)(), [Is].EqualTo({"DC", "AC", "ACDC"}))
+        Assert.That(form.CB_Range1.Items.Cast(Of String)(), [Is].EqualTo({"Auto", "5.0000 V", "50.000 V", "500.00 V", "1000.0 V"}))
+        Assert.That(form.TabControl1.TabPages.Count, [Is].EqualTo(4))
+    End Sub
+
+    <Test>
+    Public Sub Model98LosesTheOutputProgramTab()
+        form = OpenForm()
+        meter = Connect(form, 3, "98")
+        Assert.That(Connected(), [Is].True, form.LB_COM.Text)
+        Assert.That(form.TabControl1.TabPages.Count, [Is].EqualTo(3))
+        Assert.That(form.CB_Mode1.Items.Cast(Of String)(), [Is].EqualTo({"DC"}))
+    End Sub
+
+    <Test>
+    Public Sub OtherModelIsUnconnected()
+        form = OpenForm()
+        meter = Connect(form, 4, "97")
+        Assert.That(Pump(5, Function() form.LB_COM.Text.EndsWith("Unconnected")), [Is].True, form.LB_COM.Text)
+    End Sub
+
+    <Test>
+    Public Sub ReadingFollowsTheInput()
+        form = OpenForm()
+        meter = Connect(form, 5, "99")
+        meter.Command("input 1.2345")
+        Assert.That(Pump(8, Function() form.TextBox1.Text = "1.2345"), [Is].True, form.TextBox1.Text)
+        Assert.That(form.LB_unit1.Text, [Is].EqualTo("V"))
+    End Sub
+
+    <Test>
+    Public Sub OverRangeAndLowBatteryAreShown()
+        form = OpenForm()
+        meter = Connect(form, 5, "99")
+        meter.Command("input 2000")
+        Assert.That(Pump(8, Function() form.TextBox1.Text = "OL"), [Is].True, form.TextBox1.Text)
+        meter.Command("flag 20 1")
+        Assert.That(Pump(3, Function() form.GB_ILL.Text = "Low Battery"), [Is].True, form.GB_ILL.Text)
+    End Sub
+
+    <Test>
+    Public Sub PrimaryFunctionAndRangeReachTheMeter()
+        form = OpenForm()
+        meter = Connect(form, 6, "99")
+        Assert.That(Connected(), [Is].True)
+        form.CB_Mode1.SelectedIndex = 1
+        Assert.That(Pump(2, Function() Sent(meter, "CONF:VOLT:AC;LLO")), [Is].True)
+        form.CB_Range1.SelectedIndex = 2
+        Assert.That(Pump(2, Function() Sent(meter, "CONF:VOLT:AC 50;LLO")), [Is].True)
+    End Sub
+
+    <Test>
+    Public Sub SecondaryFrequencyReachesTheMeter()
+        form = OpenForm()
+        meter = Connect(form, 6, "99")
+        Assert.That(Connected(), [Is].True)
+        form.CB_Mode2.SelectedIndex = 1
+        Assert.That(Pump(2, Function() Sent(meter, "CALC:FUNC NONE;CONF:FREQ;LLO")), [Is].True)
+    End Sub
+
+    <Test>
+    Public Sub SquareWaveFrequencyAndDuty()
+        form = OpenForm()
+        meter = Connect(form, 7, "99", 9)
+        Assert.That(Pump(5, Function() form.CB_Mode2.Items.Count = 28), [Is].True)
+        Assert.That(form.CB_Mode2.Enabled, [Is].True)
+        form.CB_Mode2.SelectedIndex = 14
+        Assert.That(Pump(2, Function() Sent(meter, "SQU:FREQ 100;LLO")), [Is].True)
+        form.TrackBar0.Value = 64
+        Raise(form.TrackBar0, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        Assert.That(Pump(2, Function() Sent(meter, "SQU:DCYC:DEC 64;LLO")), [Is].True)
+        Assert.That(Pump(8, Function() form.TextBox1.Text = "25.000"), [Is].True, form.TextBox1.Text)
+        Assert.That(form.LB_unit1.Text, [Is].EqualTo("%"))
+    End Sub
+
+    <Test>
+    Public Sub PreProgrammedOutputRunsTheTable()
+        form = OpenForm()
+        meter = Connect(form, 8, "99", 9)
+        Assert.That(Connected(), [Is].True)
+        form.RB_OutProgram.Checked = True
+        Assert.That(Pump(4, Function() Sent(meter, "SQU:FREQ 100;LLO") And Sent(meter, "SQU:DCYC:DEC 64;LLO")), [Is].True)
+        Assert.That(Sent(meter, "SQU:FREQ 200;LLO"), [Is].False)
+        Assert.That(Pump(8, Function() Sent(meter, "SQU:FREQ 200;LLO") And Sent(meter, "SQU:DCYC:DEC 128;LLO")), [Is].True)
+    End Sub
+
+End Class
