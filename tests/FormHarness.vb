@@ -1,10 +1,12 @@
 ' Opens Form1 as the program does, in a folder of its own, and pumps its message loop.
 Module FormHarness
 
-    Function OpenForm() As Form1
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "cp2030-" & Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(folder)
-        Environment.CurrentDirectory = folder
+    Function OpenForm(Optional ByVal sameFolder As Boolean = False) As Form1
+        If Not sameFolder Then
+            Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "cp2030-" & Guid.NewGuid().ToString("N"))
+            IO.Directory.CreateDirectory(folder)
+            Environment.CurrentDirectory = folder
+        End If
         Dim form As New Form1
         form.Show()
         Pump(0.2)

@@ -21,6 +21,8 @@ Public Class MeterTests
         Assert.That(form.CB_Mode1.Items.Cast(Of String)(), [Is].EqualTo({"DC", "AC", "ACDC"}))
         Assert.That(form.CB_Range1.Items.Cast(Of String)(), [Is].EqualTo({"Auto", "5.0000 V", "50.000 V", "500.00 V", "1000.0 V"}))
         Assert.That(form.TabControl1.TabPages.Count, [Is].EqualTo(4))
+        meter.Command("dial 4")
+        Assert.That(Pump(5, Function() form.CB_Mode1.Text = "Resistance"), [Is].True, form.CB_Mode1.Text)
     End Sub
 
     <Test>
