@@ -59,3 +59,17 @@ Module FormHarness
     End Sub
 
 End Module
+
+' Holds the form and the meter a test opens, and discards both after it.
+Public MustInherit Class FormFixture
+
+    Protected form As Form1
+    Protected meter As MeterStandIn.Meter
+
+    <TearDown>
+    Public Sub Done()
+        Discard(form, meter)
+        meter = Nothing
+    End Sub
+
+End Class

@@ -1,13 +1,6 @@
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class MeterTests
-
-    Private form As Form1
-    Private meter As MeterStandIn.Meter
-
-    <TearDown>
-    Public Sub Done()
-        Discard(form, meter)
-    End Sub
+    Inherits FormFixture
 
     Private Function Connected() As Boolean
         Return Pump(5, Function() form.LB_COM.Text.EndsWith("Connected"))

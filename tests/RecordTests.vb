@@ -1,13 +1,6 @@
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class RecordTests
-
-    Private form As Form1
-    Private meter As MeterStandIn.Meter
-
-    <TearDown>
-    Public Sub Done()
-        Discard(form, meter)
-    End Sub
+    Inherits FormFixture
 
     ' Opens the program against a meter reading 1.5 V and waits for the reading.
     Private Sub Reading()

@@ -1,12 +1,6 @@
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class SessionTests
-
-    Private form As Form1
-
-    <TearDown>
-    Public Sub Done()
-        Discard(form)
-    End Sub
+    Inherits FormFixture
 
     <Test>
     Public Sub ClosingSavesSettingsThatTheNextStartReads()
