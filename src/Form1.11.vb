@@ -114,9 +114,9 @@ Partial Public Class Form1
 
     Private Sub TrackBar0_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TrackBar0.KeyUp
         On Error Resume Next
-        ' Acts on release of PageDown, End, Home and the arrows (34-40). It copies the track bar
-        ' into NumericUpDown0 and clears mous and key.
-        If e.KeyValue >= 34 And e.KeyValue <= 40 Then
+        ' Acts on release of PageUp, PageDown, End, Home and the arrows (33-40), the keys that set
+        ' key. It copies the track bar into NumericUpDown0 and clears mous and key.
+        If e.KeyValue >= 33 And e.KeyValue <= 40 Then
 
             Me.NumericUpDown0.Value = Me.TrackBar0.Value
             squf()
@@ -127,7 +127,7 @@ Partial Public Class Form1
 
     Private Sub NumericUpDown0_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles NumericUpDown0.KeyUp
 
-        If e.KeyValue >= 34 And e.KeyValue <= 40 Then
+        If e.KeyValue >= 33 And e.KeyValue <= 40 Then
             Me.TrackBar0.Value = Me.NumericUpDown0.Value
             If Me.CB_Range2.SelectedIndex = 0 Then '2040
                 ' Shows value/256 as a percent, truncated to 3 decimals. For 128: 128*100000/256 =
