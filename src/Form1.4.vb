@@ -303,9 +303,10 @@ Partial Public Class Form1
             Config2 = "SQU:FREQ"
             ' The cases are in CB_Frequency order, so each mode index 0 to 27 is the position
             ' of that frequency in the list. Because Option Strict is Off, each string case is
-            ' converted and compared numerically.
+            ' converted and compared numerically. FrequencyAry holds Integers, so 0.5 Hz is
+            ' stored as 0, and so is "0,5 Hz", where Val stops at the comma.
             Select Case FrequencyAry(ProgramIndex)
-                Case "0.5"
+                Case 0
                     mode2mouseb = False
                     CB_Mode2.SelectedIndex = 0
                 Case "1"

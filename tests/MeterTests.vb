@@ -106,4 +106,23 @@ Public Class MeterTests
         Assert.That(Pump(8, Function() Sent(meter, "SQU:FREQ 200;LLO") And Sent(meter, "SQU:DCYC:DEC 128;LLO")), [Is].True)
     End Sub
 
+    <Test>
+    Public Sub PreProgrammedHalfHertzAndFiveHertzUnderADecimalComma()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            form = OpenForm()
+            meter = Connect(form, 8, "99", 9)
+            Assert.That(Connected(), [Is].True)
+            form.Grid4.Row = 1 : form.Grid4.Col = 0 : form.Grid4.Text = "5 Hz"
+            form.Grid4.Col = 2 : form.Grid4.Text = "1"
+            form.Grid4.Row = 2 : form.Grid4.Col = 0 : form.Grid4.Text = "0,5 Hz"
+            form.RB_OutProgram.Checked = True
+            Assert.That(Pump(4, Function() Sent(meter, "SQU:FREQ 5;LLO")), [Is].True)
+            Assert.That(Pump(6, Function() Sent(meter, "SQU:FREQ 0.5;LLO")), [Is].True)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
 End Class
