@@ -261,7 +261,7 @@ jl3:
                                                 Else
                                                     Format2 = CheckFormat(range2)
                                                     Multiplier2 = CheckMultiplier(range2)
-                                                    If (CB_Mode2.SelectedIndex = 5 Or 4 Or PosiCode = 5 And (CB_Mode2.SelectedIndex = 3 Or 4)) And range2 = -4 Then Format2 = "0000.0" : Multiplier2 = "m"
+                                                    If (CB_Mode2.SelectedIndex = 5 Or CB_Mode2.SelectedIndex = 4 Or PosiCode = 5 And (CB_Mode2.SelectedIndex = 3 Or CB_Mode2.SelectedIndex = 4)) And range2 = -4 Then Format2 = "0000.0" : Multiplier2 = "m"
                                                 End If
                                             Else
                                                 autook4 = True : gtime = True
