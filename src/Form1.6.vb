@@ -311,9 +311,13 @@ Partial Public Class Form1
             cfonly = Val(Mid(com, 4, 1))
             PosiCode = Val(Mid(com, 23, 1)) + 1
             com = AxMSComm1.Input()
+            ' *IDN? is asked at most five times, 0.2 s apart. A meter that has not given one whole
+            ' line by then, or a port that was lost, counts as no meter.
+            Dim tries As Integer
             If ckmod = "98" Then
 
                 Do
+                    tries = tries + 1 : If tries > 5 Then Return 2
                     com = AxMSComm1.Input()
                     AxMSComm1.Output = "*IDN?" & ";LLO" & vbCrLf
                     WaitSecond((0.2))
@@ -352,6 +356,7 @@ Partial Public Class Form1
             ElseIf ckmod = "99" Then
 
                 Do
+                    tries = tries + 1 : If tries > 5 Then Return 2
                     com = AxMSComm1.Input()
                     AxMSComm1.Output = "*IDN?" & ";LLO" & vbCrLf
                     WaitSecond((0.2))

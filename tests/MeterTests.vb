@@ -125,4 +125,18 @@ Public Class MeterTests
         End Try
     End Sub
 
+    <Test>
+    Public Sub MeterSilentAfterItsStatusIsUnconnected()
+        form = OpenForm()
+        meter = New MeterStandIn.Meter(4, "99")
+        meter.Command("idn off")
+        meter.Start()
+        ' Lets the meter answer again after 15 s, so that an unbounded wait ends as Connected.
+        Using release As New Threading.Timer(Sub(state) meter.Command("idn on"), Nothing, 15000, Threading.Timeout.Infinite)
+            form.CB_COM.SelectedIndex = 3
+            Pump(2)
+            Assert.That(form.LB_COM.Text, Does.EndWith("Unconnected"))
+        End Using
+    End Sub
+
 End Class

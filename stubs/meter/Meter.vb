@@ -3,7 +3,8 @@
 ' program's commands from a state of its own: model, dial position, the signals at its inputs,
 ' the status flags and every setting the program sends.
 ' Usage: Meter.exe <COM number> <model>, e.g. "Meter.exe 1 99". Standard input takes
-' "dial N", "input X", "input2 X" and "flag P C"; each line received from the program is printed.
+' "dial N", "input X", "input2 X", "flag P C" and "idn on|off"; each line received from the program
+' is printed.
 Imports System.Globalization
 Imports System.Net
 Imports System.Net.Sockets
@@ -29,6 +30,8 @@ Public Class Meter
     Private settings As New Dictionary(Of String, String)
     Private squFreq As Double = 100
     Private squLevel As Integer = 128
+    ' False while the meter leaves *IDN? unanswered, as one that goes silent after its status.
+    Private identifies As Boolean = True
 
     ' Every line received from the program, in order.
     Public ReadOnly Received As New List(Of String)
@@ -96,7 +99,7 @@ Public Class Meter
         End Try
     End Sub
 
-    ' A command typed at the stand-in: "dial N", "input X", "input2 X" or "flag P C".
+    ' A command typed at the stand-in: "dial N", "input X", "input2 X", "flag P C" or "idn on|off".
     Public Function Command(ByVal line As String) As String
         Dim words() As String = line.Trim().Split(" "c)
         SyncLock Me
@@ -112,8 +115,10 @@ Public Class Meter
                     signal2 = Double.Parse(words(1), Inv)
                 Case "flag"
                     status(CInt(words(1)) - 1) = words(2)(0)
+                Case "idn"
+                    identifies = words(1) = "on"
                 Case Else
-                    Return "commands: dial N, input X, input2 X, flag P C"
+                    Return "commands: dial N, input X, input2 X, flag P C, idn on|off"
             End Select
         End SyncLock
         Return "ok"
@@ -153,7 +158,7 @@ Public Class Meter
             Dim text As String = Nothing
             Select Case cmd.ToUpperInvariant()
                 Case "*IDN?"
-                    text = "Fabrikam,DMM-" & model & ",000" & model & "017,1.14"
+                    If identifies Then text = "Fabrikam,DMM-" & model & ",000" & model & "017,1.14"
                 Case "CAL:READ?"
                     ' The fourth character is the temperature-unit option: 1 offers C and F.
                     text = "0001"
