@@ -8,6 +8,8 @@ Partial Public Class Form1
 
     Private Const SettingFile As String = "Setting.cfg"
     Dim c As Boolean
+    ' Set by MU_Save_Click when the report file cannot be opened for writing.
+    Dim savefailed As Boolean
 
     Private Sub CB_Range2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CB_Range2.SelectedIndexChanged
 
@@ -382,8 +384,9 @@ Partial Public Class Form1
         x = MsgBox("Do you want to save data before clearing data?", MsgBoxStyle.YesNoCancel, "Clear Data?")
         box = True
         If x = MsgBoxResult.Cancel Then Exit Sub
-        ' Data is cleared even when the save dialog opened here is cancelled.
-        If x = MsgBoxResult.Yes Then Call MU_Save_Click(sender, e)
+        ' Data is cleared even when the save dialog opened here is cancelled, but not when the
+        ' report could not be written.
+        If x = MsgBoxResult.Yes Then Call MU_Save_Click(sender, e) : If savefailed Then Exit Sub
 
         If windos32 = True Then
             ListView1.Items.Clear()
@@ -509,6 +512,7 @@ Partial Public Class Form1
 
         On Error Resume Next
 
+        savefailed = False
         SaveFileDialog1.FileName = "Default"    'Set default file name
         If SaveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             Dim FileName As String = SaveFileDialog1.FileName
@@ -517,6 +521,7 @@ Partial Public Class Form1
             ' False overwrites an existing file, and Encoding.Default writes the system ANSI code
             ' page.
             Dim sw As New System.IO.StreamWriter(FileName, False, System.Text.Encoding.Default)
+            If sw Is Nothing Then savefailed = True : MsgBox("Cannot write " & FileName, MsgBoxStyle.Exclamation, "Save Data") : Exit Sub
             Dim precomma As String
             Dim postcomma As String
             Dim comma As String
@@ -615,8 +620,13 @@ Partial Public Class Form1
                 End If
                 Exit Sub
             Case MsgBoxResult.Yes
-                ' The program exits even when the save dialog is cancelled.
+                ' The program exits even when the save dialog is cancelled, but stays open with
+                ' its rows when the report could not be written.
                 Call MU_Save_Click(sender, e)
+                If savefailed Then
+                    If sender Is Me Then e.Cancel = True
+                    Exit Sub
+                End If
 
                 ' "GTL" is sent before End so the meter leaves the lockout that ";LLO" applied,
                 ' and End then stops the process at once.

@@ -25,6 +25,12 @@ Public Class RecordTests
         Assert.That(cells(1), Does.Match("^\d\d:\d\d:\d\d$"))
         Assert.That(cells(2), [Is].EqualTo("1.5000 V;DCV"))
         Assert.That(cells(3), [Is].EqualTo("0021.0 C;Temperature"))
+        ' A report that cannot be written is reported, and the rows stay.
+        Dim yes As New DialogAnswer("Yes")
+        Dim failed As New DialogAnswer("OK", Nothing, New DialogAnswer("Save", IO.Path.Combine(Environment.CurrentDirectory, "missing", "report.csv"), yes))
+        form.BN_Clear.PerformClick()
+        Assert.That(failed.Shown, Does.StartWith("Save Data|"))
+        Assert.That(form.ListView1.Items.Count, [Is].EqualTo(1))
         Dim answer As New DialogAnswer("No")
         form.BN_Clear.PerformClick()
         Assert.That(answer.Shown, Does.Contain("save data before clearing"))
