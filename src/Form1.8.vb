@@ -344,10 +344,10 @@ Partial Public Class Form1
 
                 Else
                     If system99 Then
-                        PictureBox1.Image = Image.FromFile(AppPath & "99D.jpg")
+                        If err = False Then PictureBox1.Image = Image.FromFile(AppPath & "99D.jpg")
                         errimpact = AppPath & "99D.jpg"
                     Else
-                        PictureBox1.Image = Image.FromFile(AppPath & "98D.jpg")
+                        If err = False Then PictureBox1.Image = Image.FromFile(AppPath & "98D.jpg")
                         errimpact = AppPath & "98D.jpg"
                     End If
                     If err = False Then
