@@ -231,6 +231,7 @@ Partial Public Class Form1
         CB_Amplitude.Visible = False
         CB_Frequency.Visible = False
         NU_Duty.Visible = False
+        NU_Time1.Visible = False
     End Sub
 
     Private Sub Grid4_LeaveCell(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Grid4.LeaveCell
