@@ -210,14 +210,14 @@ Partial Public Class Form1
             Case 1
                 NU_Duty.Left = Grid4.Col * 72
                 NU_Duty.Top = Grid4.Row * 18
-                NU_Duty.Text = Grid4.Text
+                NU_Duty.Value = Grid4.Text
                 NU_Duty.Visible = True
                 NU_Duty.Focus()
                 NU_Duty.Refresh()
             Case 2
                 NU_Time1.Left = Grid4.Col * 72
                 NU_Time1.Top = Grid4.Row * 18
-                NU_Time1.Text = Grid4.Text
+                NU_Time1.Value = Grid4.Text
                 NU_Time1.Visible = True
                 NU_Time1.Focus()
                 NU_Time1.Refresh()

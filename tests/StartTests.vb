@@ -31,6 +31,13 @@ Public Class StartTests
         ClickCell(form, 2, 2)
         form.Grid4.Row = 1 : form.Grid4.Col = 1
         Assert.That(form.Grid4.Text, [Is].EqualTo("25.39"))
+        ' Opened and left without a change, a cell keeps its own value.
+        ClickCell(form, 3, 1)
+        ClickCell(form, 4, 0)
+        form.Grid4.Row = 2 : form.Grid4.Col = 2
+        Assert.That(form.Grid4.Text, [Is].EqualTo("5"))
+        form.Grid4.Row = 3 : form.Grid4.Col = 1
+        Assert.That(form.Grid4.Text, [Is].EqualTo("75.00"))
     End Sub
 
 End Class
