@@ -86,13 +86,14 @@ Public Class MeterTests
         Assert.That(Pump(2, Function() Sent(meter, "SQU:DCYC:DEC 64;LLO")), [Is].True)
         Assert.That(Pump(8, Function() form.TextBox1.Text = "25.000"), [Is].True, form.TextBox1.Text)
         Assert.That(form.LB_unit1.Text, [Is].EqualTo("%"))
-        ' PageUp moves the slider; its release sends the new level, and the readings go on.
+        ' PageUp moves the slider a large step down; its release sends the new level, and the
+        ' readings go on.
         Raise(form.TrackBar0, "OnKeyDown", New KeyEventArgs(Keys.PageUp))
-        form.TrackBar0.Value = 96
+        form.TrackBar0.Value = 48
         Raise(form.TrackBar0, "OnKeyUp", New KeyEventArgs(Keys.PageUp))
-        Assert.That(form.NumericUpDown0.Value, [Is].EqualTo(96))
-        Assert.That(Pump(2, Function() Sent(meter, "SQU:DCYC:DEC 96;LLO")), [Is].True)
-        Assert.That(Pump(8, Function() form.TextBox1.Text = "37.500"), [Is].True, form.TextBox1.Text)
+        Assert.That(form.NumericUpDown0.Value, [Is].EqualTo(48))
+        Assert.That(Pump(2, Function() Sent(meter, "SQU:DCYC:DEC 48;LLO")), [Is].True)
+        Assert.That(Pump(8, Function() form.TextBox1.Text = "18.750"), [Is].True, form.TextBox1.Text)
     End Sub
 
     <Test>
