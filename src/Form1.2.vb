@@ -3,7 +3,6 @@ Imports System.Windows.Forms
 Imports System.Data.oledb
 Imports System.Math
 Imports Microsoft
-Imports stdFormat
 
 
 Partial Public Class Form1

@@ -1,7 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports MSFlexGridLib.MSFlexGrid
-Imports ADODB
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 

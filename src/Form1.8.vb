@@ -1,7 +1,6 @@
 Imports System
 Imports System.Drawing.Printing
 Imports System.IO.Ports
-Imports ADODB
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
