@@ -11,8 +11,6 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Private Sub OneSecondTimer()
-        Dim eventSender As Object = Nothing
-        Dim eventArgs As System.EventArgs = Nothing
         ' A failing statement, such as a missing image file or a reply with too few fields, is
         ' skipped and the rest of the tick still runs.
         On Error Resume Next
@@ -53,12 +51,12 @@ kl2:
 
                 PictureBox1.Image = System.Drawing.Image.FromFile(AppPath & "linkf.gif")
 kl1:
-                err = True : comfailed = True : CB_COM_SelectedIndexChanged(eventSender, eventArgs)
+                err = True : comfailed = True : CB_COM_SelectedIndexChanged(Nothing, Nothing)
             Case 3
                 LB_COM.Text = "Port                            Failed" : LB_COM.ForeColor = Color.Red
                 GB_ILL.ForeColor = Color.Red : rest = True : GB_ILL.Text = "Communication Failed"
                 PictureBox1.Image = System.Drawing.Image.FromFile(AppPath & "cf.gif") : comfailed = True
-                CB_COM_SelectedIndexChanged(eventSender, eventArgs) : err = True
+                CB_COM_SelectedIndexChanged(Nothing, Nothing) : err = True
                 GoTo jl2
             Case Else
                 Connected = 3
@@ -89,8 +87,8 @@ jl2:
         If loopkey = False Then loopkey1 = False
         If eorrdata1 Then
             pop1 = PrePosi : pop2 = PrePosi : pop3 = PrePosi : pop4 = PrePosi : PosiCode = PrePosi
-            range1mouseb = False : CB_Range1_SelectedIndexChanged(eventSender, eventArgs) : range2mouseb = False
-            CB_Range2_SelectedIndexChanged(eventSender, eventArgs) : eorrdata1 = False : GoTo jl1
+            range1mouseb = False : CB_Range1_SelectedIndexChanged(Nothing, Nothing) : range2mouseb = False
+            CB_Range2_SelectedIndexChanged(Nothing, Nothing) : eorrdata1 = False : GoTo jl1
         End If
         If eorrdata Then
             eorrdata1 = True : eorrdata = False

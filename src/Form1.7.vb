@@ -14,8 +14,6 @@ Partial Public Class Form1
     Private Sub UpdateDisplay()
 
         On Error Resume Next
-        Dim eventArgs As System.EventArgs
-        Dim eventSender As System.Object
         ' And binds tighter than Or, so each group of And terms is one trigger: a new dial
         ' position with no error data pending, a forced refresh, entering position 9, a loop key,
         ' a pop4 change while pop2 and pop3 match pop1, or a change of Astandby while staying at
@@ -96,7 +94,7 @@ Partial Public Class Form1
                     errstr = "Illustration (Square)"
                     ' Called with Nothing for both arguments; it recomputes the output text and
                     ' sends the setting through squf.
-                    Call NumericUpDown0_ValueChanged(eventSender, eventArgs)
+                    Call NumericUpDown0_ValueChanged(Nothing, Nothing)
             End Select
 
             ' Recording the handled position, the Astandby value and the pop counters makes the
@@ -128,8 +126,6 @@ Partial Public Class Form1
 	Private Sub UpdateMode0(ByVal Type As String)
 
 		On Error Resume Next
-		Dim eventArgs As System.EventArgs
-		Dim eventSender As System.Object
 		
 		Mode0 = Type
 		
@@ -161,7 +157,7 @@ Partial Public Class Form1
 				Me.GroupBox4.Enabled = True
 
 				' Runs the Stop handler before the buttons below are disabled.
-				Me.BN_Stop_Click(eventSender, eventArgs)
+				Me.BN_Stop_Click(Nothing, Nothing)
 				
 				Me.NumericUpDown0.Visible = True
 				Me.TrackBar0.Visible = True
