@@ -603,11 +603,9 @@ Partial Public Class Form1
             ' An empty list gets a Yes/No prompt, which is mapped onto the three-way result below:
             ' Yes exits without saving, and No cancels.
             If x = MsgBoxResult.Yes Then
-                ' DialogResult.No and MsgBoxResult.No are both 7, and both Cancel values are 2, so
-                ' the casts keep the meaning.
-                x = CType(System.Windows.Forms.DialogResult.No, MsgBoxResult)
+                x = MsgBoxResult.No
             Else
-                x = CType(System.Windows.Forms.DialogResult.Cancel, MsgBoxResult)
+                x = MsgBoxResult.Cancel
             End If
         End If
         box = True

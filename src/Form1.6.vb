@@ -76,7 +76,7 @@ Partial Public Class Form1
                 ' For example, "220.00 mV" becomes " 220 mV" and "2.1000 V" becomes " 2 V", so the
                 ' next two checks restore "2.1 V".
                 Dim c As String = Str(Fix(Val(VB.Left(CB_Range1.Text, c1 - 1))))
-                Lab1.Text = CStr(c) & " " & d
+                Lab1.Text = c & " " & d
                 If PosiCode = 5 And CB_Range1.Text = "2.1000 V" Then
                     Lab1.Text = "2.1 V"
                 End If
@@ -128,7 +128,7 @@ Partial Public Class Form1
                 ' Unlike Lab1, the text taken here keeps the space. Val ignores it, so the result
                 ' is the same.
                 Dim c As String = Str(Fix(Val(VB.Left(CB_Range2.Text, c1))))
-                Lab2.Text = CStr(c) & " " & d
+                Lab2.Text = c & " " & d
             Else
                 Lab2.Text = ""
             End If
@@ -285,12 +285,12 @@ Partial Public Class Form1
     Private Function CheckMeter(ByVal str As String) As Integer
         On Error Resume Next
         If AxMSComm1.PortOpen Then
-            WaitSecond((0.1))
+            WaitSecond(0.1)
             Dim com As String
             ' This drains stale input so the status reply below is read on its own.
             com = AxMSComm1.Input()
             AxMSComm1.Output = "CAL:READ? 9A;STAT?;CAL:MOD?;LLO" & vbCrLf
-            WaitSecond((0.3))
+            WaitSecond(0.3)
             com = AxMSComm1.Input()
             ' An empty reply, or one containing '*', counts as no meter.
             If com = "" Or InStr(com, "*") > 0 Then
@@ -320,7 +320,7 @@ Partial Public Class Form1
                     tries = tries + 1 : If tries > 5 Then Return 2
                     com = AxMSComm1.Input()
                     AxMSComm1.Output = "*IDN?" & ";LLO" & vbCrLf
-                    WaitSecond((0.2))
+                    WaitSecond(0.2)
                     com = AxMSComm1.Input()
                 Loop While com = "" Or Strings.Right(com, 1) <> vbLf Or InStr(com, vbLf) <> Len(com)
 
@@ -359,7 +359,7 @@ Partial Public Class Form1
                     tries = tries + 1 : If tries > 5 Then Return 2
                     com = AxMSComm1.Input()
                     AxMSComm1.Output = "*IDN?" & ";LLO" & vbCrLf
-                    WaitSecond((0.2))
+                    WaitSecond(0.2)
                     com = AxMSComm1.Input()
                 Loop While com = "" Or Strings.Right(com, 1) <> vbLf Or InStr(com, vbLf) <> Len(com)
 
