@@ -449,24 +449,6 @@ Partial Public Class Form1
     Private Sub Interval_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles IntervalS.KeyUp, IntervalM.KeyUp, IntervalH.KeyUp
 
         On Error Resume Next
-        Dim S_Buffer As Byte
-        Dim M_Buffer As Byte
-        Dim H_Buffer As Byte
-        Dim MyBox As TextBox
-
-        H_Buffer = System.Math.Abs(Fix(Val(IntervalH.Text)))
-        M_Buffer = System.Math.Abs(Fix(Val(IntervalM.Text)))
-        S_Buffer = System.Math.Abs(Fix(Val(IntervalS.Text)))
-        Select Case e.KeyCode
-            Case Keys.Tab
-            ' Key codes 48 to 57 are the top-row digits and 96 to 105 are the keypad digits.
-            Case Keys.Back, Keys.Delete, 48 To 57, 96 To 105
-                If H_Buffer = 0 And M_Buffer = 0 And S_Buffer = 0 Then
-                    MyBox = CType(sender, TextBox)
-                End If
-            Case Else
-                MyBox = CType(sender, TextBox)
-        End Select
         mgpnzj()
 
     End Sub
@@ -474,9 +456,6 @@ Partial Public Class Form1
     Private Sub ChechNumeric_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles IntervalS.KeyDown, IntervalM.KeyDown, IntervalH.KeyDown, TB_Buffer.KeyDown
 
         On Error Resume Next
-        Dim MyBox As TextBox
-
-        MyBox = CType(sender, TextBox)
         mgpnzj()
 
     End Sub
@@ -484,24 +463,6 @@ Partial Public Class Form1
     Private Sub TB_Buffer_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TB_Buffer.KeyUp
 
         On Error Resume Next
-        Dim Buffer As Integer
-        Dim MyBox As TextBox
-
-        Buffer = System.Math.Abs(Fix(Val(TB_Buffer.Text)))
-        Select Case e.KeyCode
-            Case Keys.Tab
-            Case Keys.Back, Keys.Delete
-                If Buffer = 0 Then
-                    MyBox = CType(sender, TextBox)
-                End If
-            Case 48 To 57, 96 To 105
-                ' For a digit key, a buffer of 0 or above 65525 counts as out of range.
-                If Buffer > 65525 Or Buffer = 0 Then
-                    MyBox = CType(sender, TextBox)
-                End If
-            Case Else
-                MyBox = CType(sender, TextBox)
-        End Select
         mgpnzj()
 
     End Sub
