@@ -114,9 +114,9 @@ Partial Public Class Form1
 
     Private Sub TrackBar0_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TrackBar0.KeyUp
         On Error Resume Next
-        ' Acts on release of PageUp, PageDown, End, Home and the arrows (33-40), the keys that set
+        ' Acts on release of PageUp, PageDown, End, Home and the arrows, the keys that set
         ' key. It copies the track bar into NumericUpDown0 and clears mous and key.
-        If e.KeyValue >= 33 And e.KeyValue <= 40 Then
+        If e.KeyValue >= Keys.PageUp And e.KeyValue <= Keys.Down Then
 
             Me.NumericUpDown0.Value = Me.TrackBar0.Value
             squf()
@@ -127,7 +127,7 @@ Partial Public Class Form1
 
     Private Sub NumericUpDown0_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles NumericUpDown0.KeyUp
 
-        If e.KeyValue >= 33 And e.KeyValue <= 40 Then
+        If e.KeyValue >= Keys.PageUp And e.KeyValue <= Keys.Down Then
             Me.TrackBar0.Value = Me.NumericUpDown0.Value
             If Me.CB_Range2.SelectedIndex = 0 Then '2040
                 ' Shows value/256 as a percent, truncated to 3 decimals. For 128: 128*100000/256 =
@@ -147,14 +147,14 @@ Partial Public Class Form1
 
     Private Sub TrackBar0_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TrackBar0.KeyDown
 
-        ' Sets key for PageUp, PageDown, End, Home and the arrows (33-40).
-        If e.KeyValue >= 33 And e.KeyValue <= 40 Then key = True
+        ' Sets key for PageUp, PageDown, End, Home and the arrows.
+        If e.KeyValue >= Keys.PageUp And e.KeyValue <= Keys.Down Then key = True
 
     End Sub
 
     Private Sub NumericUpDown0_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles NumericUpDown0.KeyDown
 
-        If e.KeyValue >= 33 And e.KeyValue <= 40 Then key = True
+        If e.KeyValue >= Keys.PageUp And e.KeyValue <= Keys.Down Then key = True
 
     End Sub
 #Region "self developed"
