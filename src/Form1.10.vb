@@ -449,21 +449,21 @@ Partial Public Class Form1
     Private Sub Interval_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles IntervalS.KeyUp, IntervalM.KeyUp, IntervalH.KeyUp
 
         On Error Resume Next
-        mgpnzj()
+        CleanIntervalAndBuffer()
 
     End Sub
 
     Private Sub ChechNumeric_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles IntervalS.KeyDown, IntervalM.KeyDown, IntervalH.KeyDown, TB_Buffer.KeyDown
 
         On Error Resume Next
-        mgpnzj()
+        CleanIntervalAndBuffer()
 
     End Sub
 
     Private Sub TB_Buffer_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TB_Buffer.KeyUp
 
         On Error Resume Next
-        mgpnzj()
+        CleanIntervalAndBuffer()
 
     End Sub
 

@@ -344,7 +344,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Cleans the interval and buffer fields before they are used for recording.
     ''' </summary>
-    Private Sub mgpnzj()
+    Private Sub CleanIntervalAndBuffer()
         Dim c1, c2 As String
         c1 = ""
         c2 = ""
@@ -501,8 +501,8 @@ Partial Public Class Form1
                 ' Recording stops once the list holds as many entries as TB_Buffer allows.
                 If ListView1.Items.Count < (Val(Me.TB_Buffer.Text)) Then
                     ' A reading is taken when the second count is a multiple of H*3600+M*60+S. For
-                    ' 0 h 1 m 30 s that is seconds 0, 90, 180 and so on. mgpnzj keeps this total
-                    ' at 1 or more.
+                    ' 0 h 1 m 30 s that is seconds 0, 90, 180 and so on. CleanIntervalAndBuffer keeps
+                    ' this total at 1 or more.
                     If RecordTime Mod (Val(Me.IntervalH.Text) * 3600 + Val(Me.IntervalM.Text) * 60 + Val(Me.IntervalS.Text)) = 0 Then Call BN_Manual_Click(sender, e)
                 Else
                     Call BN_Stop_Click(sender, e)
