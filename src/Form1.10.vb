@@ -339,10 +339,10 @@ Partial Public Class Form1
         Datenew = ListView1.Items.Add(CStr(ListView1.Items.Count + 1))
         Datenew.EnsureVisible()
         Datenew.SubItems.Add(TimeMemo)
-        ' ° and Ω are kept only when both DBCScode and windos32 are set; otherwise "°C" becomes
+        ' ° and Ω are kept only when both DBCScode and windows32 are set; otherwise "°C" becomes
         ' "C" and "kΩ" becomes "kohm".
         If DBCScode = True Then
-            If windos32 = True Then
+            If windows32 = True Then
                 x = LB_unit1.Text
                 y = LB_unit2.Text
             Else
@@ -388,7 +388,7 @@ Partial Public Class Form1
         ' report could not be written.
         If x = MsgBoxResult.Yes Then Call MU_Save_Click(sender, e) : If savefailed Then Exit Sub
 
-        If windos32 = True Then
+        If windows32 = True Then
             ListView1.Items.Clear()
         Else
             y = ListView1.Items.Count
@@ -453,7 +453,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ChechNumeric_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles IntervalS.KeyDown, IntervalM.KeyDown, IntervalH.KeyDown, TB_Buffer.KeyDown
+    Private Sub CheckNumeric_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles IntervalS.KeyDown, IntervalM.KeyDown, IntervalH.KeyDown, TB_Buffer.KeyDown
 
         On Error Resume Next
         CleanIntervalAndBuffer()

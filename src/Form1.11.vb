@@ -134,11 +134,11 @@ Partial Public Class Form1
                 ' 50000, Int, then /1000 gives 50.000.
                 Me.TextBox1.Text = Format(Int((Me.TrackBar0.Value * 100000) / 256) / 1000, "00.000")
             Else
-                Call ferqformat()
+                Call SetFreqFormat()
                 ' Frequency is 1000/Range2 * value/256, cut rather than rounded to the step
                 ' freqlong gives. For Range2 "10", value 128 and freqlong 100: 0.1*0.5*1000*100 =
                 ' 5000, Fix, then /100 gives 50.
-                Me.TextBox1.Text = Format(Fix(1 / Val(Range2) * Me.TrackBar0.Value / 256 * 1000 * freqlong) / freqlong, ferq)
+                Me.TextBox1.Text = Format(Fix(1 / Val(Range2) * Me.TrackBar0.Value / 256 * 1000 * freqlong) / freqlong, FreqFormat)
             End If
             squf()
             key = False

@@ -22,7 +22,7 @@ Partial Public Class Form1
         osInfo = Environment.OSVersion
         ' On non-NT platforms the unit labels get a larger font and a fixed size.
         If osInfo.Platform = PlatformID.Win32NT Then
-            windos32 = True
+            windows32 = True
         Else
             LB_unit1.Font = New Font(LB_unit1.Font.Name, 17, LB_unit1.Font.Style)
             LB_unit1.Size = New Size(71, 32)

@@ -85,13 +85,13 @@ jl2:
         ' even on the paths below that discard it.
         Dim recdata As String = AxMSComm1.Input
         If loopkey = False Then loopkey1 = False
-        If eorrdata1 Then
+        If errordata1 Then
             pop1 = PrePosi : pop2 = PrePosi : pop3 = PrePosi : pop4 = PrePosi : PosiCode = PrePosi
             range1mouseb = False : CB_Range1_SelectedIndexChanged(Nothing, Nothing) : range2mouseb = False
-            CB_Range2_SelectedIndexChanged(Nothing, Nothing) : eorrdata1 = False : GoTo jl1
+            CB_Range2_SelectedIndexChanged(Nothing, Nothing) : errordata1 = False : GoTo jl1
         End If
-        If eorrdata Then
-            eorrdata1 = True : eorrdata = False
+        If errordata Then
+            errordata1 = True : errordata = False
             TextBox1.Text = "" : LB_unit1.Text = "" : TextBox2.Text = "" : LB_unit2.Text = "" : Lab1.Text = "" : Lab2.Text = "" : GoTo jl1
         End If
         loopkey = False
@@ -110,10 +110,10 @@ jl2:
             offlink = 3
         End If
         ' sec1 starts a three-tick chain: this tick drops the reply, the next clears the display
-        ' (eorrdata), and the one after restores the position history from PrePosi (eorrdata1).
+        ' (errordata), and the one after restores the position history from PrePosi (errordata1).
         If sec1 Then
             sec1 = False
-            eorrdata = True : nodata = False : offlink = 3
+            errordata = True : nodata = False : offlink = 3
             TextBox1.Text = "" : LB_unit1.Text = "" : TextBox2.Text = "" : LB_unit2.Text = "" : Lab1.Text = "" : Lab2.Text = ""
             GoTo jl1
         End If
@@ -150,9 +150,9 @@ jl3:
             Select Case Len(strAry(0))
                 Case 23
                     i420mA = Mid(strAry(0), 7, 1) : sysdb = Mid(strAry(0), 4, 1)
-                    ' This shifts the position history before PosiCode is overwritten, so Pop1
+                    ' This shifts the position history before PosiCode is overwritten, so pop1
                     ' holds the previous tick's code.
-                    Pop4 = Pop3 : Pop3 = Pop2 : Pop2 = Pop1 : Pop1 = PosiCode
+                    pop4 = pop3 : pop3 = pop2 : pop2 = pop1 : pop1 = PosiCode
                     ' The status digit is offset by one, so "0" gives 1 and "8" gives PosiCode 9.
                     PosiCode = Val(Mid(strAry(0), 17, 1)) + 1
                     Dim Ren As String = Mid(strAry(0), 15, 1)
@@ -249,9 +249,9 @@ jl3:
                                                     Multiplier2 = ""
                                                     If valuerang = False Then
                                                         If Env = "CEL" Then
-                                                            If windos32 Then Unit2 = "°C" Else Unit2 = "C"
+                                                            If windows32 Then Unit2 = "°C" Else Unit2 = "C"
                                                         Else
-                                                            If windos32 Then Unit2 = "°F" Else Unit2 = "F"
+                                                            If windows32 Then Unit2 = "°F" Else Unit2 = "F"
                                                         End If
                                                         UpdateRange2("Env")
                                                     End If
@@ -338,9 +338,9 @@ jl3:
                                 ValueDisp2 = 0 : ValueDisp1 = 0 : sec3time += 1
                                 If sec3time = 5 Then sec3 = False : sec3time = 0 Else GoTo jl1
                             End If
-                            ' A single odd entry in the history is replaced, e.g. Pop1..Pop4 =
+                            ' A single odd entry in the history is replaced, e.g. pop1..pop4 =
                             ' 3,3,5,3 becomes 3,3,3,3.
-                            If Pop4 <> Pop3 And Pop1 = Pop2 And Pop1 = Pop4 Then Pop3 = Pop1
+                            If pop4 <> pop3 And pop1 = pop2 And pop1 = pop4 Then pop3 = pop1
                             Call UpdateDisplay()
                     End Select
             End Select

@@ -229,11 +229,11 @@ Partial Public Class Form1
                     If CB_Range2.SelectedIndex = 0 Then
                         TextBox1.Text = Format(ValueDisp2, Format1)
                     Else
-                        ferqformat()
+                        SetFreqFormat()
                         ' The period in ms is 1/Range2 * TrackBar0.Value/256 * 1000, cut to steps
                         ' of 1/freqlong. For example, Range2 "1000" with a value of 128 gives 0.5
                         ' ms.
-                        TextBox1.Text = Format(Fix(1 / Val(Range2) * TrackBar0.Value / 256 * 1000 * freqlong) / (freqlong), ferq)
+                        TextBox1.Text = Format(Fix(1 / Val(Range2) * TrackBar0.Value / 256 * 1000 * freqlong) / (freqlong), FreqFormat)
                     End If
                 End If
             End If

@@ -18,7 +18,7 @@ Partial Public Class Form1
         ' position with no error data pending, a forced refresh, entering position 9, a loop key,
         ' a pop4 change while pop2 and pop3 match pop1, or a change of Astandby while staying at
         ' position 8.
-        If PrePosi <> PosiCode And eorrdata1 = False And eorrdata = False And pop2 <> pop1 _
+        If PrePosi <> PosiCode And errordata1 = False And errordata = False And pop2 <> pop1 _
                 Or posiok = True _
                 Or PrePosi <> PosiCode And PosiCode = 9 Or loopkey = True Or loopkey1 = True _
                 Or pop4 <> pop1 And pop2 = pop1 And pop3 = pop1 Or Astandby <> Astandby1 And _
@@ -102,7 +102,7 @@ Partial Public Class Form1
             PrePosi = PosiCode
 
             Astandby1 = Astandby
-            eorrdata1 = False
+            errordata1 = False
             posiok = False
 
             gtime = True
@@ -199,32 +199,32 @@ Partial Public Class Form1
 			' gives 99.609.
 			Me.TextBox1.Text = VB.Format(Int(TrackBar0.Value * 100000 / 256) / 1000, "00.000")
 		Else
-			Call ferqformat()
-			' Range2 is read with Val; freqlong matches the decimals of ferq, so Fix(x * freqlong)
+			Call SetFreqFormat()
+			' Range2 is read with Val; freqlong matches the decimals of FreqFormat, so Fix(x * freqlong)
 			' / freqlong truncates to exactly the digits shown. With Range2 "10" and slider 128: 1
 			' / 10 * 128 / 256 * 1000 = 50, shown as 50.000.
-			Me.TextBox1.Text = VB.Format(Fix(1 / VB.Val(Range2) * TrackBar0.Value / 256 * 1000 * freqlong) / freqlong, ferq)
+			Me.TextBox1.Text = VB.Format(Fix(1 / VB.Val(Range2) * TrackBar0.Value / 256 * 1000 * freqlong) / freqlong, FreqFormat)
 		End If
 	End Sub
 	''' <summary>
 	''' The tests run in rising order so the last threshold passed wins: below 1 gives one decimal,
 	''' at least 1 gives two, at least 10 gives three, and at least 100 gives four.
 	''' </summary>
-	Private Sub ferqformat()
+	Private Sub SetFreqFormat()
 		On Error Resume Next
 		
-		ferq = "0000.0"
+		FreqFormat = "0000.0"
 		freqlong = 10
 		If VB.Val(Range2) >= 1 Then
-			ferq = "000.00"
+			FreqFormat = "000.00"
 			freqlong = 100
 		End If
 		If VB.Val(Range2) >= 10 Then
-			ferq = "00.000"
+			FreqFormat = "00.000"
 			freqlong = 1000
 		End If
 		If VB.Val(Range2) >= 100 Then
-			ferq = "0.0000"
+			FreqFormat = "0.0000"
 			freqlong = 10000
 		End If
 	End Sub
@@ -265,8 +265,8 @@ Partial Public Class Form1
 		If Me.CB_Range2.SelectedIndex() = 0 Then
 			Me.TextBox1.Text = VB.Format(Int(TrackBar0.Value * 100000 / 256) / 1000, "00.000")
 		Else
-			Call ferqformat()
-			Me.TextBox1.Text = VB.Format(Fix(1 / VB.Val(Range2) * TrackBar0.Value / 256 * 1000 * freqlong) / freqlong, ferq)
+			Call SetFreqFormat()
+			Me.TextBox1.Text = VB.Format(Fix(1 / VB.Val(Range2) * TrackBar0.Value / 256 * 1000 * freqlong) / freqlong, FreqFormat)
 		End If
 		Call squf()
 	End Sub
@@ -332,7 +332,7 @@ Partial Public Class Form1
                 If system99 = True Then
                     Me.CB_Mode1.Items.Add("Temp.K")
                     Me.CB_Mode1.Items.Add("Temp.J")
-                    If windos32 = True Then
+                    If windows32 = True Then
                         Me.CB_Mode1.Items.Add("Temp.K_(0°C)")
                         Me.CB_Mode1.Items.Add("Temp.J_(0°C)")
                     Else
@@ -341,7 +341,7 @@ Partial Public Class Form1
                     End If
                 Else
                     Me.CB_Mode1.Items.Add("Temp.K")
-                    If windos32 = True Then
+                    If windows32 = True Then
                         Me.CB_Mode1.Items.Add("Temp.K_(0°C)")
                     Else
                         Me.CB_Mode1.Items.Add("Temp.K_(0C)")
@@ -447,8 +447,8 @@ Partial Public Class Form1
 				'7
 				Me.CB_Range1.Items.Add("Auto")
 				If Europe = True Then
-                    ' windos32 selects the Ω sign; otherwise the unit is spelled as "ohm".
-                    If windos32 = True Then
+                    ' windows32 selects the Ω sign; otherwise the unit is spelled as "ohm".
+                    If windows32 = True Then
                         Me.CB_Range1.Items.Add("500,00 Ω")
                         Me.CB_Range1.Items.Add("5,0000 kΩ")
                         Me.CB_Range1.Items.Add("50,000 kΩ")
@@ -464,14 +464,14 @@ Partial Public Class Form1
                         Me.CB_Range1.Items.Add("50,000 Mohm")
                     End If
                     If system99 = True Then
-                        If windos32 = True Then
+                        If windows32 = True Then
                             Me.CB_Range1.Items.Add("500,00 MΩ")
                         Else
                             Me.CB_Range1.Items.Add("500,00 Mohm")
                         End If
                     End If
                 Else
-                    If windos32 = True Then
+                    If windows32 = True Then
                         Me.CB_Range1.Items.Add("500.00 Ω")
                         Me.CB_Range1.Items.Add("5.0000 kΩ")
                         Me.CB_Range1.Items.Add("50.000 kΩ")
@@ -487,7 +487,7 @@ Partial Public Class Form1
                         Me.CB_Range1.Items.Add("50.000 Mohm")
                     End If
                     If system99 = True Then
-                        If windos32 = True Then
+                        If windows32 = True Then
                             Me.CB_Range1.Items.Add("500.00 MΩ")
                         Else
                             Me.CB_Range1.Items.Add("500.00 Mohm")

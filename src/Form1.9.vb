@@ -51,9 +51,9 @@ Partial Public Class Form1
                 Select Case CB_Range1.Text
                     Case "Celsius"
                         Range1 = " CEL"
-                        ' windos32 picks the degree and ohm glyphs. Otherwise ASCII letters are
+                        ' windows32 picks the degree and ohm glyphs. Otherwise ASCII letters are
                         ' used.
-                        If windos32 Then
+                        If windows32 Then
                             Unit1 = "°C"
                         Else
                             Unit1 = "C"
@@ -70,7 +70,7 @@ Partial Public Class Form1
                             If CB_Mode1.SelectedIndex = 2 Then Range1 = " K,CEL;SYST:TCOM 1"
                         End If
                     Case "Fahrenheit"
-                        If windos32 Then
+                        If windows32 Then
                             Unit1 = "°F"
                         Else
                             Unit1 = "F"
@@ -87,7 +87,7 @@ Partial Public Class Form1
                 End Select
                 Format1 = "0000.0"
             Case "R"
-                If windos32 Then
+                If windows32 Then
                     Unit1 = "Ω"
                 Else
                     Unit1 = "ohm"
