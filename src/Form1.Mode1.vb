@@ -4,11 +4,6 @@ Imports System.IO.Ports
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-    
-
     ''' <summary>
     ''' Reacts to a change in the function list. It sets the caption, the wiring picture, the
     ''' configuration command in Config1 and the command tag in Function1, then updates the Mode2

@@ -3,13 +3,6 @@ Option Explicit On
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Form Element"
-#End Region
-
-#Region "Variables"
-
-#End Region
-
 #Region "ComboBox Range"
 	Private Sub CB_Range1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CB_Range1.SelectedIndexChanged
 		' When both flags are set the handler exits before touching any field, so the previous

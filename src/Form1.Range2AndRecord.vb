@@ -2,10 +2,6 @@ Partial Public Class Form1
 
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
     Private Const SettingFile As String = "Setting.cfg"
     Dim c As Boolean
     ' Set by MU_Save_Click when the report file cannot be opened for writing.

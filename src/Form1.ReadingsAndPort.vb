@@ -6,10 +6,6 @@ Imports System.Drawing
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
 #Region "CP-2030 Sub and Function"
 
     '----- Sub for Auto Range -----
