@@ -26,8 +26,8 @@ Partial Public Class Form1
 
         ' CRLF is folded to CR before splitting. A lone CR therefore also starts a new value,
         ' while a lone LF stays inside one.
-        SBSetup = Replace(SBSetup, vbCrLf, Chr(13))
-        strAry1 = SBSetup.Split(Chr(13))
+        SBSetup = Replace(SBSetup, vbCrLf, ControlChars.Cr)
+        strAry1 = SBSetup.Split(ControlChars.Cr)
         Me.Text = strAry1(0)
         Me.CB_COM.SelectedIndex = Val(strAry1(1))
         Me.IntervalH.Text = strAry1(2)
@@ -286,8 +286,7 @@ Partial Public Class Form1
 
     Private Sub CB_Range1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CB_Range1.KeyUp
         wheel = False
-        '38 up 40down 37left 39 right
-        If e.KeyValue > 36 And e.KeyValue < 41 Then
+        If e.KeyValue >= Keys.Left And e.KeyValue <= Keys.Down Then
             keyd = False
             CB_Range1_SelectedIndexChanged(sender, e)
         End If
@@ -295,7 +294,7 @@ Partial Public Class Form1
 
     Private Sub CB_Range2_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CB_Range2.KeyUp
         wheel = False
-        If e.KeyValue > 36 And e.KeyValue < 41 Then
+        If e.KeyValue >= Keys.Left And e.KeyValue <= Keys.Down Then
             keyd = False
             CB_Range2_SelectedIndexChanged(sender, e)
         End If
@@ -303,7 +302,7 @@ Partial Public Class Form1
 
     Private Sub CB_Mode2_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CB_Mode2.KeyUp
         wheel = False
-        If e.KeyValue > 36 And e.KeyValue < 41 Then
+        If e.KeyValue >= Keys.Left And e.KeyValue <= Keys.Down Then
             keyd = False
             CB_Mode2_SelectedIndexChanged(sender, e)
         End If
@@ -311,7 +310,7 @@ Partial Public Class Form1
 
     Private Sub CB_Mode1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CB_Mode1.KeyUp
         wheel = False
-        If e.KeyValue > 36 And e.KeyValue < 41 Then
+        If e.KeyValue >= Keys.Left And e.KeyValue <= Keys.Down Then
             keyd = False
             CB_Mode1_SelectedIndexChanged(sender, e)
         End If
